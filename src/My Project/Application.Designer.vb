@@ -1,0 +1,23 @@
+''-----------------------------------------------------------
+'' 起動: My.Application（Sub Main はコンパイラーが MyType WindowsForms から生成）
+''-----------------------------------------------------------
+
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.ColorMapEditor.frmMain
+        End Sub
+
+    End Class
+
+End Namespace
