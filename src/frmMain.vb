@@ -303,6 +303,7 @@ Public Class frmMain
             prcControlEnabled(True)
 
         Catch ex As Exception
+            prcControlEnabled(True)
             Dim strMessage As String = ex.Message
             MessageBox.Show(strMessage, cmnSoftwareName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
