@@ -3,7 +3,8 @@
 ''' <summary>
 ''' Shows the real frmMain, so Load runs as at a start, and answers every modal box it raises:
 ''' a DialogResult clicks that button, a String is typed into the dialog's text field (a file
-''' name or an input) and accepted, an Action(Of Form) works the dialog itself. A box with no answer queued gets OK.
+''' name or an input) and accepted, an Action(Of Form) works the dialog itself. A box with no
+''' answer queued gets OK.
 ''' </summary>
 Friend NotInheritable Class Driver
     Implements IDisposable
@@ -44,7 +45,7 @@ Friend NotInheritable Class Driver
         Next
     End Sub
 
-    Public Shared Function Find(ByVal parent As Control, ByVal match As Func(Of Control, Boolean)) As Control
+    Private Shared Function Find(ByVal parent As Control, ByVal match As Func(Of Control, Boolean)) As Control
         For Each c As Control In parent.Controls
             If match(c) Then Return c
             Dim found As Control = Find(c, match)

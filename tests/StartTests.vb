@@ -10,8 +10,9 @@ Public Class StartTests
             Assert.False(d.Form.mnuItemSaveAuto.Enabled)
             Assert.False(d.Form.Timer.Enabled)
 
+            ' the activation check answers "unregistered, trial": no registration prompt
             d.Form.tsmiHelpActivate.PerformClick()
-            Assert.True(CBool(d.Field("cmnTrial")))
+            Assert.Single(d.Boxes)
         End Using
     End Sub
 
