@@ -235,9 +235,9 @@ Public Class frmMain
 
     'フォームクロージング
     Private Sub frmColorMapMaker_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' If the save check answers Yes while the trial flag is set, mnuItemSave_Click only shows
-        ' its notice, so closing goes on without writing the file. The same holds for New and
-        ' Open.
+        ' If the save check answers Yes but nothing is saved (the trial's notice, a cancelled
+        ' dialog or a failed write), the document stays edited and closing is cancelled. New and
+        ' Open stop the same way.
         Try
             Dim rst As DialogResult
 
@@ -247,6 +247,11 @@ Public Class frmMain
                 Case DialogResult.Yes
                     '保存
                     mnuItemSave_Click(sender, e)
+                    If blnEdited Then
+                        '保存されなかった場合は終了処理キャンセル
+                        e.Cancel = True
+                        Exit Sub
+                    End If
 
                 Case DialogResult.No
                     '保存しない
@@ -571,6 +576,10 @@ Public Class frmMain
                 Case DialogResult.Yes
                     '保存
                     mnuItemSave_Click(sender, e)
+                    If blnEdited Then
+                        '保存されなかった場合は中止
+                        Exit Sub
+                    End If
 
                 Case DialogResult.No
                     '保存しない
@@ -614,6 +623,10 @@ Public Class frmMain
                 Case DialogResult.Yes
                     '保存
                     mnuItemSave_Click(sender, e)
+                    If blnEdited Then
+                        '保存されなかった場合は中止
+                        Exit Sub
+                    End If
 
                 Case DialogResult.No
                     '保存しない

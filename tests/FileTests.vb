@@ -64,6 +64,11 @@ Public Class FileTests
             Assert.Single(d.Boxes)
             Assert.Single(d.Rows())
 
+            ' Yes, then the trial's refusal: nothing was saved, so the list stays
+            d.Answers.Enqueue(DialogResult.Yes)
+            d.Form.mnuItemNew.PerformClick()
+            Assert.Single(d.Rows())
+
             d.Answers.Enqueue(DialogResult.No)
             d.Form.tbtnNew.PerformClick()
             Assert.Empty(d.Rows())
@@ -124,6 +129,11 @@ Public Class FileTests
             d.Form.mnuItemExit.PerformClick()
             Assert.True(d.Form.Visible)
             Assert.False(IO.File.Exists(autosave))
+
+            d.Answers.Enqueue(DialogResult.Yes)
+            d.Form.mnuItemExit.PerformClick()
+            Assert.Equal("試用版ではファイルを保存することができません。", d.Boxes.Last())
+            Assert.True(d.Form.Visible)
 
             d.Answers.Enqueue(DialogResult.No)
             d.Form.mnuItemExit.PerformClick()
