@@ -703,9 +703,12 @@ Public Class frmMain
                 Exit Sub
             End If
 
-            ' The status bar's file name changes only when writing succeeded.
+            ' The status bar's file name changes, and the document counts as saved, only when
+            ' writing succeeded.
             If fblnSaveColorMapFile(cmnOpenFilename) Then
                 slblFile.Text = cmnOpenFilename
+            Else
+                Exit Sub
             End If
 
             '---------------------------------
@@ -1249,8 +1252,8 @@ Public Class frmMain
     Private Function fblnSaveColorMapFile(ByVal strFilename As String) As Boolean
         ' Writes the list to strFilename in the format chosen by its extension, overwriting any
         ' existing file with code page 932 text. Returns False when the user declines the .clr
-        ' conversion or on any error, which is reported here. Returns True otherwise, including
-        ' for an extension with no writer.
+        ' conversion, for an extension with no writer, or on any error, which is reported here.
+        ' Returns True otherwise.
         Dim fi As System.IO.FileInfo
         Dim intColorCount As Integer
         Dim sngColorValue() As Double
@@ -1437,10 +1440,10 @@ Public Class frmMain
                             End If
                         End Using
 
-                    ' No file is written, but True is still returned.
+                    ' No file is written, so False is returned.
                     Case Else
                         'for new file 保存時
-
+                        Return False
                 End Select
             End With
             Return True
