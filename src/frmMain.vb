@@ -1495,7 +1495,6 @@ Public Class frmMain
                                 .Items.RemoveAt(i)
                                 Exit For
                             Case DialogResult.No
-                                blnEdited = False
                                 mnuItemSave.Enabled = blnEdited
                                 tbtnSave.Enabled = blnEdited
                                 Exit Sub

@@ -28,6 +28,7 @@ Public Class ListTests
             d.Add("10", 255, 9, 9, 9)
             Assert.Equal("境界値が重複します。" & vbNewLine & "上書きしますか。", d.Boxes.Single())
             Assert.Equal({"10 255 1 2 3"}, d.Rows())
+            Assert.True(d.Form.mnuItemSave.Enabled)
 
             d.Answers.Enqueue(DialogResult.Yes)
             d.Add("10", 255, 9, 9, 9)
