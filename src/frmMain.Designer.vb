@@ -197,7 +197,7 @@ Partial Class frmMain
         'mnuItemNew
         '
         Me.mnuItemNew.Name = "mnuItemNew"
-        Me.mnuItemNew.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.F), System.Windows.Forms.Keys)
+        Me.mnuItemNew.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
         Me.mnuItemNew.Size = New System.Drawing.Size(214, 22)
         Me.mnuItemNew.Text = "新規(&N)"
         '
