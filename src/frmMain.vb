@@ -1632,7 +1632,9 @@ Public Class frmMain
         ' The preview is cleared first, so an early exit leaves an empty box rather than a stale
         ' bar.
         If Not blnSave Then
+            Dim imgOld As Image = pbxSample.Image
             pbxSample.Image = Nothing
+            If imgOld IsNot Nothing Then imgOld.Dispose()
         End If
         ' A bar needs at least two boundaries.
         If intItemsCount < 2 Then
@@ -1851,12 +1853,14 @@ Public Class frmMain
                 intPen = 0.5F
                 ' The white line is drawn first so the half-pixel boundary line in colors(j) shows
                 ' over white rather than over the gradient.
-                gfx.DrawLines(New Pen(Color.White, intPen), New Point() {New Point(intStartX, intBmpBoder(j)), _
-                                                                         New Point(intEndX, intBmpBoder(j))})
+                Using penWhite As New Pen(Color.White, intPen), penColor As New Pen(colors(j), intPen)
+                    gfx.DrawLines(penWhite, New Point() {New Point(intStartX, intBmpBoder(j)), _
+                                                         New Point(intEndX, intBmpBoder(j))})
 
-                '色枠線 上境界線
-                gfx.DrawLines(New Pen(colors(j), intPen), New Point() {New Point(intStartX, intBmpBoder(j)), _
-                                                                       New Point(intEndX, intBmpBoder(j))})
+                    '色枠線 上境界線
+                    gfx.DrawLines(penColor, New Point() {New Point(intStartX, intBmpBoder(j)), _
+                                                         New Point(intEndX, intBmpBoder(j))})
+                End Using
                 brush2.Dispose()
             End If
         Next
@@ -2033,6 +2037,7 @@ Public Class frmMain
 
         '後処理
         gfx.Dispose()
+        fntLabel.Dispose()
         ' The preview keeps the bitmap; in save mode it is written to a file instead.
         If blnSave = False Then
             pbxSample.Image = cmp
