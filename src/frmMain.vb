@@ -1469,20 +1469,20 @@ Public Class frmMain
                 ' Matching is on the text in column 0, not on the number, so it depends on both
                 ' sides formatting the Single the same way.
                 If .Items(i).SubItems(0).Text = sngValue.ToString Then
-                    ' intSabuneo(0) counts how many of the four color fields already match; slots
+                    ' intColorMatch(0) counts how many of the four color fields already match; slots
                     ' 1–4 hold the new alpha, R, G and B.
-                    Dim intSabuneo() As Integer = New Integer() {0, intAlfa, intR, intG, intB}
+                    Dim intColorMatch() As Integer = New Integer() {0, intAlfa, intR, intG, intB}
                     Dim j As Integer
 
                     For j = 1 To 4
-                        If .Items(i).SubItems(j).Text = intSabuneo(j) Then
-                            intSabuneo(0) += 1
+                        If .Items(i).SubItems(j).Text = intColorMatch(j) Then
+                            intColorMatch(0) += 1
                         End If
                     Next
 
                     ' All four match, meaning same value and same color, so nothing changes and
                     ' the list is not marked edited.
-                    If intSabuneo(0) = 4 Then
+                    If intColorMatch(0) = 4 Then
                         Console.WriteLine("同値処理")
                         Exit Sub
                     Else
