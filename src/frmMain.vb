@@ -1256,7 +1256,7 @@ Public Class frmMain
         ' Returns True otherwise.
         Dim fi As System.IO.FileInfo
         Dim intColorCount As Integer
-        Dim sngColorValue() As Double
+        Dim dblColorValue() As Double
         Dim sngAlfa() As Single
         Dim sngR() As Single
         Dim sngG() As Single
@@ -1264,7 +1264,7 @@ Public Class frmMain
         Dim dblValueTemp As Double
         Dim lenValueSize As Integer
         Dim i As Integer
-        Dim sngValueMax As Double
+        Dim dblValueMax As Double
 
         Dim lstV As ListView
         Try
@@ -1278,7 +1278,7 @@ Public Class frmMain
                 intColorCount = .Items.Count
                 ' With an empty list these become zero-length arrays (upper bound −1), which VB
                 ' allows.
-                ReDim sngColorValue(intColorCount - 1)
+                ReDim dblColorValue(intColorCount - 1)
                 ReDim sngAlfa(intColorCount - 1)
                 ReDim sngR(intColorCount - 1)
                 ReDim sngG(intColorCount - 1)
@@ -1295,13 +1295,13 @@ Public Class frmMain
                         ReDim strValue(intColorCount - 1)
 
                         lenValueSize = 0
-                        sngValueMax = 0
+                        dblValueMax = 0
                         If intColorCount > 0 Then
-                            sngValueMax = Val(.Items(intColorCount - 1).SubItems(0).Text)
+                            dblValueMax = Val(.Items(intColorCount - 1).SubItems(0).Text)
                         End If
 
                         For i = 0 To intColorCount - 1
-                            sngColorValue(i) = Val(.Items(i).SubItems(0).Text)
+                            dblColorValue(i) = Val(.Items(i).SubItems(0).Text)
                             ' Colors are stored as fractions with five decimals: 128 becomes
                             ' 0.50196, which reads back as CInt(0.50196 × 255) = 128.
                             sngAlfa(i) = Val(.Items(i).SubItems(1).Text) / 255
@@ -1310,7 +1310,7 @@ Public Class frmMain
                             sngB(i) = Val(.Items(i).SubItems(4).Text) / 255
 
                             'value set
-                            dblValueTemp = (sngColorValue(i) - sngColorValue(0)) / (sngValueMax - sngColorValue(0)) * 255
+                            dblValueTemp = (dblColorValue(i) - dblColorValue(0)) / (dblValueMax - dblColorValue(0)) * 255
                             ' The value is rescaled to 0–255 between the first and last rows, so
                             ' 10, 35, 60 become 0, 127.5, 255. With one row, or with first and
                             ' last equal, this is 0/0 on Doubles, so "NaN" is written instead of
@@ -1330,7 +1330,7 @@ Public Class frmMain
                                 ' The header's count, first value and last value let the reader
                                 ' undo the 0–255 scaling. An empty list writes a header of three
                                 ' zeros and no rows.
-                                sr.WriteLine(intColorCount & " " & sngColorValue(0) & " " & sngColorValue(intColorCount - 1))
+                                sr.WriteLine(intColorCount & " " & dblColorValue(0) & " " & dblColorValue(intColorCount - 1))
                                 For i = 0 To intColorCount - 1
                                     sr.WriteLine( _
                                         mivarexlib.fstrWithSpace(strValue(i), lenValueSize, True) & " " & _
@@ -1354,11 +1354,11 @@ Public Class frmMain
                                      "保存処理を継続しますか。"
                         Select Case MessageBox.Show(strMessage, Text, MessageBoxButtons.YesNo)
                             Case DialogResult.Yes
-                                'reformat sngColorValue
+                                'reformat dblColorValue
                                 For i = 0 To intColorCount - 1
                                     ' Alpha is not read because the .clr layout has none, so
                                     ' transparency is lost in this format.
-                                    sngColorValue(i) = Val(.Items(i).SubItems(0).Text)
+                                    dblColorValue(i) = Val(.Items(i).SubItems(0).Text)
                                     sngR(i) = Val(.Items(i).SubItems(2).Text)
                                     sngG(i) = Val(.Items(i).SubItems(3).Text)
                                     sngB(i) = Val(.Items(i).SubItems(4).Text)
@@ -1373,7 +1373,7 @@ Public Class frmMain
                                         For i = 0 To intColorCount - 1
                                             ' Each value becomes a percent of the first-to-last
                                             ' span: 10, 35, 60 become 0, 50, 100.
-                                            dblValueTemp = (sngColorValue(i) - sngColorValue(0)) / (sngColorValue(intColorCount - 1) - sngColorValue(0)) * 100
+                                            dblValueTemp = (dblColorValue(i) - dblColorValue(0)) / (dblColorValue(intColorCount - 1) - dblColorValue(0)) * 100
 
                                             sr.WriteLine( _
                                                 mivarexlib.fstrWithSpace(dblValueTemp.ToString("0.000000"), 11, False) & " " & _
@@ -1400,20 +1400,20 @@ Public Class frmMain
                         ReDim strValue(intColorCount - 1)
 
                         lenValueSize = 0
-                        sngValueMax = 0
+                        dblValueMax = 0
                         If intColorCount > 0 Then
-                            sngValueMax = Val(.Items(intColorCount - 1).SubItems(0).Text)
+                            dblValueMax = Val(.Items(intColorCount - 1).SubItems(0).Text)
                         End If
 
                         For i = 0 To intColorCount - 1
-                            sngColorValue(i) = Val(.Items(i).SubItems(0).Text)
+                            dblColorValue(i) = Val(.Items(i).SubItems(0).Text)
                             sngAlfa(i) = Val(.Items(i).SubItems(1).Text)
                             sngR(i) = Val(.Items(i).SubItems(2).Text)
                             sngG(i) = Val(.Items(i).SubItems(3).Text)
                             sngB(i) = Val(.Items(i).SubItems(4).Text)
 
                             'value set
-                            strValue(i) = sngColorValue(i)
+                            strValue(i) = dblColorValue(i)
 
                             'find bigger than the value length
                             lenValueSize = Math.Max(lenValueSize, strValue(i).Length)
@@ -1425,10 +1425,10 @@ Public Class frmMain
                         '<value> <a[0~255]> <r> <g> <b>
                         Using sr = New System.IO.StreamWriter(strFilename, False, ec)
                             If intColorCount > 0 Then
-                                sr.WriteLine(intColorCount & " " & sngColorValue(0) & " " & sngColorValue(intColorCount - 1))
+                                sr.WriteLine(intColorCount & " " & dblColorValue(0) & " " & dblColorValue(intColorCount - 1))
                                 For i = 0 To intColorCount - 1
                                     sr.WriteLine( _
-                                        mivarexlib.fstrWithSpace(sngColorValue(i), lenValueSize, True) & " " & _
+                                        mivarexlib.fstrWithSpace(dblColorValue(i), lenValueSize, True) & " " & _
                                         mivarexlib.fstrWithSpace(sngAlfa(i), 3, False) & " " & _
                                         mivarexlib.fstrWithSpace(sngR(i), 3, False) & " " & _
                                         mivarexlib.fstrWithSpace(sngG(i), 3, False) & " " & _
@@ -1838,7 +1838,7 @@ Public Class frmMain
             If intBmpHs(j) > 0 Then
                 Dim rect2 As Rectangle
                 Dim brush2 As Drawing2D.LinearGradientBrush
-                Dim intPen As Single
+                Dim sngPen As Single
 
                 rect2 = New Rectangle(intStartX, intBmpBoder(j), intBarW, intBmpHs(j))
                 ' The gradient runs from colors(j) at the top border to colors(j + 1) at the
@@ -1850,10 +1850,10 @@ Public Class frmMain
                 gfx.FillRectangle(brush2, rect2)
 
                 '白枠線
-                intPen = 0.5F
+                sngPen = 0.5F
                 ' The white line is drawn first so the half-pixel boundary line in colors(j) shows
                 ' over white rather than over the gradient.
-                Using penWhite As New Pen(Color.White, intPen), penColor As New Pen(colors(j), intPen)
+                Using penWhite As New Pen(Color.White, sngPen), penColor As New Pen(colors(j), sngPen)
                     gfx.DrawLines(penWhite, New Point() {New Point(intStartX, intBmpBoder(j)), _
                                                          New Point(intEndX, intBmpBoder(j))})
 
@@ -1898,7 +1898,7 @@ Public Class frmMain
         Dim intPlaceMin As Integer
         Dim intPlaceMax As Integer
         Dim intPlaceDistance As Integer
-        Dim intPlaceNumber As Integer
+        Dim intSign As Integer
         Dim sngScaleStep As Single
         Dim sngScaleStart As Single
         Dim sngBmpTemp1 As Single
@@ -1976,11 +1976,11 @@ Public Class frmMain
                 intPlaceDistance = Math.Abs(intPlaceMax - intPlaceMin)
 
                 '負の値の場合は符号を反転
-                intPlaceNumber = 1
+                intSign = 1
                 If sngValues(0) > 0 Then
-                    intPlaceNumber = 1
+                    intSign = 1
                 Else
-                    intPlaceNumber = -1
+                    intSign = -1
                 End If
 
                 '目盛値の配列（1～9 × 10^n）
@@ -1992,21 +1992,21 @@ Public Class frmMain
                 intBufArrayCount = 0
                 For intPlace As Integer = intPlaceMin To intPlaceMax
                     For intInterval As Integer = 1 To 9
-                        sngBufArray(intBufArrayCount) = CType(intInterval * Math.Pow(10, intPlace) * intPlaceNumber, Single)
+                        sngBufArray(intBufArrayCount) = CType(intInterval * Math.Pow(10, intPlace) * intSign, Single)
                         Console.WriteLine("LC = " & intBufArrayCount & " / " & ((intPlaceDistance + 1) * 9 - 1) & "    Val = " & sngBufArray(intBufArrayCount))
                         intBufArrayCount += 1
                     Next
                 Next
 
-                sngBmpToCorrectDiff = CType(sngDiffRate - Math.Log10(Math.Abs(sngValues(0))) * intPlaceNumber, Single)
+                sngBmpToCorrectDiff = CType(sngDiffRate - Math.Log10(Math.Abs(sngValues(0))) * intSign, Single)
 
-                For intIndexSngMath As Integer = 0 To sngBufArray.Length - 1
+                For intBufIndex As Integer = 0 To sngBufArray.Length - 1
                     ' Only candidates between the first and last value are drawn. Every tick gets
                     ' a label when intPlaceDistance is at most 2; otherwise only mantissas 1 and 5
                     ' ("1.0E" or "5.0E" in the formatted text) are labelled.
-                    If sngBufArray(intIndexSngMath) >= sngValues(0) AndAlso sngBufArray(intIndexSngMath) <= sngValues(intItemsCount - 1) Then
+                    If sngBufArray(intBufIndex) >= sngValues(0) AndAlso sngBufArray(intBufIndex) <= sngValues(intItemsCount - 1) Then
                         '（範囲内）
-                        sngBmpTemp1 = CType(Math.Log10(Math.Abs(sngBufArray(intIndexSngMath))) * intPlaceNumber + sngBmpToCorrectDiff, Single)
+                        sngBmpTemp1 = CType(Math.Log10(Math.Abs(sngBufArray(intBufIndex))) * intSign + sngBmpToCorrectDiff, Single)
                         intBuf2 = CInt(sngBmpTemp1 * sngBmpPraH)
 
                         '目盛線の描画
@@ -2015,10 +2015,10 @@ Public Class frmMain
 
                         '目盛値は桁数が少ない場合はすべて、それ以外は1と5のみ表示
                         If intPlaceDistance <= 2 OrElse _
-                           sngBufArray(intIndexSngMath).ToString("0.0E+00").Contains(strKisuu) OrElse _
-                           sngBufArray(intIndexSngMath).ToString("0.0E+00").Contains("5.0E") Then
-                            Console.WriteLine(sngBufArray(intIndexSngMath).ToString)
-                            sngLabelValue = sngBufArray(intIndexSngMath)
+                           sngBufArray(intBufIndex).ToString("0.0E+00").Contains(strKisuu) OrElse _
+                           sngBufArray(intBufIndex).ToString("0.0E+00").Contains("5.0E") Then
+                            Console.WriteLine(sngBufArray(intBufIndex).ToString)
+                            sngLabelValue = sngBufArray(intBufIndex)
                             strBmpValues = mivarexlib.fstrWithSpace(sngLabelValue.ToString("0.0E+00"), 10, False)
 
                             ' Unlike the other two scales, the offset here uses the string length
