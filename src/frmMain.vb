@@ -510,25 +510,21 @@ Public Class frmMain
     '色選択
     Private Sub pbxLegend_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbxLegend.DoubleClick
         Try
-            Dim dlg As ColorDialog
-            dlg = ColorDialog
-            dlg.Color = Color.FromArgb(Convert.ToInt32(nudAlfa.Value), _
-                                       Convert.ToInt32(nudR.Value), _
-                                       Convert.ToInt32(nudG.Value), _
-                                       Convert.ToInt32(nudB.Value))
-            dlg.FullOpen = True
+            ColorDialog.Color = Color.FromArgb(Convert.ToInt32(nudAlfa.Value), _
+                                               Convert.ToInt32(nudR.Value), _
+                                               Convert.ToInt32(nudG.Value), _
+                                               Convert.ToInt32(nudB.Value))
+            ColorDialog.FullOpen = True
             ' The dialog result is not checked. The dialog has no alpha: after OK its color comes
             ' back fully opaque, so nudAlfa is reset to 255. After Cancel it returns the color set
             ' above, leaving all four fields unchanged. ColorDialog is the form's shared instance,
-            ' so FullOpen and custom colors persist between uses; setting dlg to Nothing only
-            ' drops the local reference.
-            dlg.ShowDialog()
-            pbxLegend.BackColor = dlg.Color
-            nudAlfa.Value = dlg.Color.A
-            nudR.Value = dlg.Color.R
-            nudG.Value = dlg.Color.G
-            nudB.Value = dlg.Color.B
-            dlg = Nothing
+            ' so FullOpen and custom colors persist between uses.
+            ColorDialog.ShowDialog()
+            pbxLegend.BackColor = ColorDialog.Color
+            nudAlfa.Value = ColorDialog.Color.A
+            nudR.Value = ColorDialog.Color.R
+            nudG.Value = ColorDialog.Color.G
+            nudB.Value = ColorDialog.Color.B
 
             btnListItemAdd.Focus()
 
@@ -1266,14 +1262,12 @@ Public Class frmMain
         Dim i As Integer
         Dim dblValueMax As Double
 
-        Dim lstV As ListView
         Try
 
             '--------------------------------------------------------
             'set data
             '--------------------------------------------------------
-            lstV = lstvColorBorder
-            With lstV
+            With lstvColorBorder
                 '色数
                 intColorCount = .Items.Count
                 ' With an empty list these become zero-length arrays (upper bound −1), which VB
@@ -1876,7 +1870,7 @@ Public Class frmMain
                                 New Point(intStartX, intBmpBoder(0))}
         gfx.DrawLines(Pens.Black, pntFrame)
 
-        fntLabel = New Font("MS Gothic", CSng(intFontSize))
+        fntLabel = New Font("MS Gothic", intFontSize)
 
         Dim intPointX As Integer
         Dim intPointY As Integer
@@ -1904,8 +1898,6 @@ Public Class frmMain
         Dim sngBmpTemp1 As Single
         Dim sngLabelValue As Single
         Dim intBuf2 As Integer
-        Dim objTemp1 As Object
-        Dim objTemp2 As Object
         Dim sngBufArray() As Single
         Dim intBufArrayCount As Integer
         Const strKisuu As String = "1.0E"
@@ -1966,11 +1958,7 @@ Public Class frmMain
                 intPlaceMax = mivarexlib.fintGetPlaceNumber(sngValues(intItemsCount - 1))
 
                 If intPlaceMin > intPlaceMax Then
-                    objTemp1 = intPlaceMin
-                    objTemp2 = intPlaceMax
-                    mivarexlib.SWAP(objTemp1, objTemp2)
-                    intPlaceMax = CInt(objTemp2)
-                    intPlaceMin = CInt(objTemp1)
+                    mivarexlib.SWAP(intPlaceMin, intPlaceMax)
                 End If
 
                 intPlaceDistance = Math.Abs(intPlaceMax - intPlaceMin)
