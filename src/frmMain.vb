@@ -350,7 +350,7 @@ Public Class frmMain
     End Sub
 
     'リストアイテムの全削除
-    Private Sub btnDelelteAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteAll.Click
+    Private Sub btnDeleteAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteAll.Click
         Try
             Dim result As DialogResult
             Dim strMessage As String = lblColorBorderList.Text & "を消去します。"
